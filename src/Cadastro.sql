@@ -1,0 +1,13 @@
+CREATE DATABASE Cadastro;
+GO
+
+USE Cadastro;
+GO
+
+CREATE TABLE dbo.Alunos (
+    Id INT NOT NULL IDENTITY PRIMARY KEY,
+    Nome NVARCHAR(50) NULL,
+    Idade INT NULL,
+    Email NVARCHAR(50) NULL
+);
+GO

@@ -50,6 +50,9 @@ Partial Public Class MainWindow
                 If System.Windows.MessageBox.Show("Deseja excluir este registro ?", "Confirma Exclusão !", MessageBoxButton.YesNo) <> MessageBoxResult.Yes Then
                     e.Handled = True
                 Else
+                    ' The shared context may hold this row as it was first read: reload it so the
+                    ' DELETE checks the current column values.
+                    contexto.Refresh(RefreshMode.OverwriteCurrentValues, querySelectedAluno)
                     contexto.Alunos.DeleteOnSubmit(querySelectedAluno)
                     contexto.SubmitChanges()
                     txtStatus.Text = "O registro foi excluído."
